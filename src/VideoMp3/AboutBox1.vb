@@ -1,0 +1,16 @@
+Namespace VideoMp3
+Public NotInheritable Class AboutBox1
+
+    Private Sub AboutBox1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Shows the product name and version from the assembly's information.
+        Me.Text = String.Format("About {0}", My.Application.Info.ProductName)
+        Me.LabelProductName.Text = My.Application.Info.ProductName
+        Me.LabelVersion.Text = String.Format("Version {0}", My.Application.Info.Version.ToString)
+    End Sub
+
+    Private Sub OKButton_Click(sender As Object, e As EventArgs) Handles OKButton.Click
+        Me.Close()
+    End Sub
+
+End Class
+End Namespace
