@@ -54,6 +54,10 @@ Public Class JobTests
             Part(form, "TextBox1").Text = "clip.mp4"
             Assert.Equal("Choose an output folder", ClickForMessage(form, "Button3"))
             Assert.False(Part(form, "BackgroundWorker1").IsBusy)
+            Part(form, "TextBox1").Text = "D:\v\Clip.MP3"
+            Part(form, "TextBox2").Text = "D:\v\Clip.mp3"
+            Assert.Equal("The output would overwrite the input file", ClickForMessage(form, "Button3"))
+            Assert.False(Part(form, "BackgroundWorker1").IsBusy)
         End Using
     End Sub
 

@@ -126,6 +126,10 @@ Public Class Form1
             MsgBox("Choose an output folder", MsgBoxStyle.Critical)
             Exit Sub
         End If
+        If LCase(TextBox2.Text) = LCase(TextBox1.Text) Then
+            MsgBox("The output would overwrite the input file", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         If IO.File.Exists(TextBox2.Text) = True Then
         End If
         BackgroundWorker1.RunWorkerAsync()

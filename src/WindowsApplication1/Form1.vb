@@ -24,7 +24,7 @@ Public Class Form1
         Dim dosyaAdi As String
         dosyaAdi = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
         ' The output goes beside the input, e.g. D:\v\clip.avi gives D:\v\clip.mp3. An .mp3 input
-        ' gives its own path.
+        ' gives its own path, which Convert refuses.
         Me.TextBox2.Text = (dosyaBilgi.Directory.FullName + "\" & dosyaAdi & ".mp3")
 
 
@@ -132,6 +132,8 @@ Public Class Form1
             MsgBox("First add a video file to convert", MsgBoxStyle.Critical)
         ElseIf Me.TextBox2.Text = "" Then
             MsgBox("Choose an output folder", MsgBoxStyle.Critical)
+        ElseIf LCase(Me.TextBox2.Text) = LCase(Me.TextBox1.Text) Then
+            MsgBox("The output would overwrite the input file", MsgBoxStyle.Critical)
         Else
             If (System.IO.File.Exists(TextBox2.Text)) = True Then
             End If
