@@ -38,6 +38,7 @@ Public Class JobTests
             Part(form, "TextBox2").Text = Path.GetDirectoryName(clip) & "\clip.mp3"
             Dim completed = AnswerMessageBox()
             Part(form, "Button3").PerformClick()
+            Part(form, "Button3").PerformClick()
             Assert.Equal("Completed", Pump(completed))
             Dim bar = Part(form, "ProgressBar1")
             Assert.Equal(bar.Maximum, bar.Value)

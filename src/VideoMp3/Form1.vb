@@ -132,6 +132,8 @@ Public Class Form1
         End If
         If IO.File.Exists(TextBox2.Text) = True Then
         End If
+        ' RunWorkerAsync would throw while a conversion runs, so a click then starts nothing.
+        If BackgroundWorker1.IsBusy Then Exit Sub
         BackgroundWorker1.RunWorkerAsync()
 
     End Sub

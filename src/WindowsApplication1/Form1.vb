@@ -137,8 +137,8 @@ Public Class Form1
         Else
             If (System.IO.File.Exists(TextBox2.Text)) = True Then
             End If
-            ' RunWorkerAsync throws if a conversion is already running.
-            Me.BackgroundWorker1.RunWorkerAsync()
+            ' RunWorkerAsync would throw while a conversion runs, so a click then starts nothing.
+            If Not Me.BackgroundWorker1.IsBusy Then Me.BackgroundWorker1.RunWorkerAsync()
 
         End If
     End Sub
