@@ -48,6 +48,20 @@ Public Class JobTests
     End Sub
 
     <Theory, InlineData("VideoMp3"), InlineData("WindowsApplication1")>
+    Public Sub ConvertSaysWhenFfmpegFails(program As String)
+        Dim clip = Path.GetTempFileName() & ".mp4"
+        File.WriteAllText(clip, "not a video")
+        Using form = ShowForm1(program)
+            Part(form, "TextBox1").Text = clip
+            Part(form, "TextBox2").Text = Path.ChangeExtension(clip, ".mp3")
+            Dim failed = AnswerMessageBox()
+            Part(form, "Button3").PerformClick()
+            Assert.Equal("Conversion failed", Pump(failed))
+            Assert.Equal(0, Part(form, "ProgressBar1").Value)
+        End Using
+    End Sub
+
+    <Theory, InlineData("VideoMp3"), InlineData("WindowsApplication1")>
     Public Sub ConvertAsksForTheInputThenTheOutput(program As String)
         Using form = ShowForm1(program)
             Assert.Equal("First add a video file to convert", ClickForMessage(form, "Button3"))

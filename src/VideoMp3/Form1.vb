@@ -105,6 +105,15 @@ Public Class Form1
 
 
         Loop Until proc.HasExited And sonuc = Nothing Or sonuc = ""
+        ' The exit code stays -1 when ffmpeg.exe could not be started.
+        Dim cikisKodu As Integer = -1
+        proc.WaitForExit()
+        cikisKodu = proc.ExitCode
+        If Not cikisKodu = 0 Then
+            start = Nothing
+            MsgBox("Conversion failed", MsgBoxStyle.Critical)
+            Return 1
+        End If
 
         If Not ProgressBar1.Value = ProgressBar1.Maximum Then
             ProgressBar1.Value = ProgressBar1.Maximum

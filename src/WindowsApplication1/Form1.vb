@@ -117,6 +117,15 @@ Public Class Form1
             ' at the first empty line or end of stream.
             If proc.HasExited And duration = Nothing Or duration = "" Then Exit Do
         Loop
+        ' exitCode stays -1 when ffmpeg.exe could not be started.
+        Dim exitCode As Integer = -1
+        proc.WaitForExit()
+        exitCode = proc.ExitCode
+        If exitCode <> 0 Then
+            start = False
+            MsgBox("Conversion failed", MsgBoxStyle.Critical)
+            Return 1
+        End If
         If Not Me.ProgressBar1.Value = Me.ProgressBar1.Maximum Then
             Me.ProgressBar1.Value = Me.ProgressBar1.Maximum
         End If
