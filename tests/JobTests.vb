@@ -41,6 +41,7 @@ Public Class JobTests
             Part(form, "Button3").PerformClick()
             Assert.Equal("Completed", Pump(completed))
             Dim bar = Part(form, "ProgressBar1")
+            Assert.Equal(504844, bar.Maximum)
             Assert.Equal(bar.Maximum, bar.Value)
         End Using
         Dim mp3 = Path.ChangeExtension(clip, ".mp3")
@@ -58,6 +59,22 @@ Public Class JobTests
             Part(form, "Button3").PerformClick()
             Assert.Equal("Conversion failed", Pump(failed))
             Assert.Equal(0, Part(form, "ProgressBar1").Value)
+        End Using
+    End Sub
+
+    <Theory, InlineData("VideoMp3"), InlineData("WindowsApplication1")>
+    Public Sub ProgressFollowsTheOutputUpToTheEstimate(program As String)
+        Using form = ShowForm1(program)
+            Dim hidden = BindingFlags.NonPublic Or BindingFlags.Instance
+            Dim estimate = form.GetType().GetMethod("zaman", hidden).Invoke(form, {"  Duration: 01:02:03.04, start: 0.000000"})
+            Assert.Equal(62 * 504843.8, estimate)
+
+            Dim bar = Part(form, "ProgressBar1")
+            bar.Maximum = 1
+            Part(form, "TextBox2").Text = GetType(JobTests).Assembly.Location
+            CObj(form).start = True
+            form.GetType().GetMethod("Timer1_Tick", hidden).Invoke(form, {Nothing, EventArgs.Empty})
+            Assert.Equal(1, bar.Value)
         End Using
     End Sub
 

@@ -151,7 +151,8 @@ Public Class Form1
         Dim satır() As String
         Dim ızge As String
         ' For "  Duration: 00:03:25.04, start: 0.0" the parts after splitting are "  Duration", "
-        ' 00", "03" and "25.04".
+        ' 00", "03" and "25.04". The MP3 takes about 504843.8 bytes a minute; under a minute counts
+        ' as one.
         satır = text.Split(",")
         ızge = satır(0)
         Dim ppızge() As String
@@ -160,20 +161,15 @@ Public Class Form1
 
         If ppızge(1) = " 00" Then
             If Not ppızge(2) = "00" Then
-                Dim gerçmiktarf As New IO.FileInfo("D:\ourvideo\yeni\ilahi.mp4")
-
-                Dim nbtes As Double = gerçmiktarf.Length - (ppızge(2) * 504843.8)
+                Dim nbtes As Double = ppızge(2) * 504843.8
                 Return nbtes
             Else
-
-                Dim gerçmiktarf As New IO.FileInfo("D:\ourvideo\yeni\ilahi.mp4")
-
-                Dim nbtes As Double = gerçmiktarf.Length - (504843.8)
+                Dim nbtes As Double = 504843.8
                 Return nbtes
             End If
 
         Else
-
+            Return (ppızge(1) * 60 + ppızge(2)) * 504843.8
         End If
     End Function
 

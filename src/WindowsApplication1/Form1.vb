@@ -47,9 +47,9 @@ Public Class Form1
         If start = True Then
             If IO.File.Exists(TextBox2.Text) = True Then
                 Dim file As IO.FileInfo = New IO.FileInfo(TextBox2.Text)
-                ' The value is the output size in bytes, so Maximum must be a byte estimate. The
+                ' The value is the output size in bytes, capped at Maximum, a byte estimate. The
                 ' designer starts it at 1,000,000,000.
-                ProgressBar1.Value = file.Length
+                ProgressBar1.Value = Math.Min(file.Length, ProgressBar1.Maximum)
             End If
         End If
 
@@ -152,8 +152,8 @@ Public Class Form1
         End If
     End Sub
     Private Function zaman(ByVal text As String)
-        ' "  Duration: 00:00:42.10, start..." splits into "  Duration", " 00", "00", "42.10". Only
-        ' zero hours returns a value; otherwise Nothing.
+        ' "  Duration: 00:00:42.10, start..." splits into "  Duration", " 00", "00", "42.10".
+        ' The MP3 takes about 504843.8 bytes a minute; under a minute counts as one.
         Dim parts() As String = (text.Split(","))
 
         Dim bolunmus As String = parts(0)
@@ -161,19 +161,18 @@ Public Class Form1
         If bolunmus2(1) = " 00" Then
 
             If bolunmus2(2) <> "00" Then
-                Dim file As New IO.FileInfo("D:\ourvideo\yeni\ilahi.mp4")
                 Dim toplam As Double
-                toplam = file.Length - bolunmus2(2) * 504843.8
+                toplam = bolunmus2(2) * 504843.8
                 Return toplam
             Else
-                Dim file As New IO.FileInfo("D:\ourvideo\yeni\ilahi.mp4")
                 Dim toplam As Double
-                toplam = file.Length - 504843.8
+                toplam = 504843.8
 
                 Return toplam
 
             End If
-
+        Else
+            Return (bolunmus2(1) * 60 + bolunmus2(2)) * 504843.8
         End If
 
 
