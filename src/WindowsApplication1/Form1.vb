@@ -68,7 +68,7 @@ Public Class Form1
         start = True
         Dim inputfile As String
         Dim outputfile As String
-        Dim duration As String
+        Dim line As String
         Dim args As String
 
 
@@ -77,8 +77,8 @@ Public Class Form1
         inputfile = TextBox1.Text.Replace(Chr(34), "")
         outputfile = TextBox2.Text.Replace(Chr(34), "")
 
-        Dim verion As String
-        verion = Application.StartupPath & "\ffmpeg.exe"
+        Dim ffmpegpath As String
+        ffmpegpath = Application.StartupPath & "\ffmpeg.exe"
 
         Dim qscale As Integer = 15
         ' With C:\a.mp4 this gives: -i "C:\a.mp4" -ar 22050 -qscale 15 -y "C:\a.mp3". -y
@@ -86,7 +86,7 @@ Public Class Form1
         args = " -i " & Chr(34) & inputfile & Chr(34) & " -ar 22050 -qscale " & qscale & " -y " & Chr(34) & outputfile & Chr(34)
 
         Dim info As New ProcessStartInfo()
-        info.FileName = verion
+        info.FileName = ffmpegpath
         info.Arguments = args
         ' Redirecting the streams requires UseShellExecute False.
         info.UseShellExecute = False
@@ -98,7 +98,7 @@ Public Class Form1
         proc.StartInfo = info
         proc.Start()
         ' ffmpeg writes its header and progress to standard error.
-        Dim input As StreamReader = proc.StandardError
+        Dim errorReader As StreamReader = proc.StandardError
         Do
 
 
@@ -106,16 +106,16 @@ Public Class Form1
 
             End If
 
-            duration = input.ReadLine 'cikis bilgisinden okumayi baslat.
+            line = errorReader.ReadLine 'cikis bilgisinden okumayi baslat.
 
-            If duration.Contains("Duration") = True Then
+            If line.Contains("Duration") = True Then
 
-                Me.ProgressBar1.Maximum = zaman(duration)
+                Me.ProgressBar1.Maximum = zaman(line)
             End If
 
             ' And binds tighter than Or, and a String equals Nothing when empty. So the loop ends
             ' at the first empty line or end of stream.
-            If proc.HasExited And duration = Nothing Or duration = "" Then Exit Do
+            If proc.HasExited And line = Nothing Or line = "" Then Exit Do
         Loop
         ' exitCode stays -1 when ffmpeg.exe could not be started.
         Dim exitCode As Integer = -1
