@@ -148,28 +148,26 @@ Public Class Form1
 
     End Sub
     Private Function zaman(text As String)
-        Dim satır() As String
-        Dim ızge As String
+        Dim parts() As String
+        Dim durationText As String
         ' For "  Duration: 00:03:25.04, start: 0.0" the parts after splitting are "  Duration", "
         ' 00", "03" and "25.04". The MP3 takes about 504843.8 bytes a minute; under a minute counts
         ' as one.
-        satır = text.Split(",")
-        ızge = satır(0)
-        Dim ppızge() As String
-        ppızge = ızge.Split(":")
+        parts = text.Split(",")
+        durationText = parts(0)
+        Dim timeParts() As String
+        timeParts = durationText.Split(":")
 
 
-        If ppızge(1) = " 00" Then
-            If Not ppızge(2) = "00" Then
-                Dim nbtes As Double = ppızge(2) * 504843.8
-                Return nbtes
+        If timeParts(1) = " 00" Then
+            If Not timeParts(2) = "00" Then
+                Return timeParts(2) * 504843.8
             Else
-                Dim nbtes As Double = 504843.8
-                Return nbtes
+                Return 504843.8
             End If
 
         Else
-            Return (ppızge(1) * 60 + ppızge(2)) * 504843.8
+            Return (timeParts(1) * 60 + timeParts(2)) * 504843.8
         End If
     End Function
 

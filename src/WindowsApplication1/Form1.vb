@@ -154,25 +154,20 @@ Public Class Form1
     Private Function zaman(ByVal text As String)
         ' "  Duration: 00:00:42.10, start..." splits into "  Duration", " 00", "00", "42.10".
         ' The MP3 takes about 504843.8 bytes a minute; under a minute counts as one.
-        Dim parts() As String = (text.Split(","))
+        Dim parts() As String = text.Split(",")
 
-        Dim bolunmus As String = parts(0)
-        Dim bolunmus2() As String = (bolunmus.Split(":"))
-        If bolunmus2(1) = " 00" Then
+        Dim durationText As String = parts(0)
+        Dim timeParts() As String = durationText.Split(":")
+        If timeParts(1) = " 00" Then
 
-            If bolunmus2(2) <> "00" Then
-                Dim toplam As Double
-                toplam = bolunmus2(2) * 504843.8
-                Return toplam
+            If timeParts(2) <> "00" Then
+                Return timeParts(2) * 504843.8
             Else
-                Dim toplam As Double
-                toplam = 504843.8
-
-                Return toplam
+                Return 504843.8
 
             End If
         Else
-            Return (bolunmus2(1) * 60 + bolunmus2(2)) * 504843.8
+            Return (timeParts(1) * 60 + timeParts(2)) * 504843.8
         End If
 
 
