@@ -34,10 +34,9 @@ Public Class Form1
         Control.CheckForIllegalCrossThreadCalls = False
         If start = True Then
             If System.IO.File.Exists(TextBox2.Text) Then
-                Dim myss As New System.IO.FileInfo(TextBox2.Text)
-                Dim sizef As Integer = myss.Length
+                Dim file As New System.IO.FileInfo(TextBox2.Text)
                 ' Value may not exceed Maximum, so the byte count is capped there.
-                ProgressBar1.Value = Math.Min(sizef, ProgressBar1.Maximum)
+                ProgressBar1.Value = Math.Min(file.Length, ProgressBar1.Maximum)
             End If
         End If
     End Sub
@@ -74,11 +73,11 @@ Public Class Form1
         Dim Output As String = TextBox2.Text
         Dim sonuc As String
         ffmpegpath = Application.StartupPath & "\ffmpeg.exe"
-        Dim quol As Integer = 15
+        Dim qscale As Integer = 15
         ' Quotes are stripped from both paths so neither can end the quoting early; -y overwrites
         ' an existing output without a prompt. Example: D:\v\a b.mp4 gives -i "D:\v\a b.mp4" -ar
         ' 22050 -qscale 15 -y "D:\v\a b.mp3".
-        tomp3 = " -i " & Chr(34) & Input.Replace(Chr(34), "") & Chr(34) & " -ar 22050 -qscale " & quol & " -y " & Chr(34) & Output.Replace(Chr(34), "") & Chr(34)
+        tomp3 = " -i " & Chr(34) & Input.Replace(Chr(34), "") & Chr(34) & " -ar 22050 -qscale " & qscale & " -y " & Chr(34) & Output.Replace(Chr(34), "") & Chr(34)
         Dim procInfo As New ProcessStartInfo
         procInfo.FileName = ffmpegpath
         procInfo.Arguments = tomp3
@@ -107,11 +106,11 @@ Public Class Form1
 
         Loop Until proc.HasExited And sonuc = Nothing Or sonuc = ""
         ' The exit code stays -1 when ffmpeg.exe could not be started.
-        Dim cikisKodu As Integer = -1
+        Dim exitCode As Integer = -1
         proc.WaitForExit()
-        cikisKodu = proc.ExitCode
-        If Not cikisKodu = 0 Then
-            start = Nothing
+        exitCode = proc.ExitCode
+        If Not exitCode = 0 Then
+            start = False
             MsgBox("Conversion failed", MsgBoxStyle.Critical)
             Return 1
         End If
@@ -119,8 +118,8 @@ Public Class Form1
         If Not ProgressBar1.Value = ProgressBar1.Maximum Then
             ProgressBar1.Value = ProgressBar1.Maximum
         End If
-        ' Nothing sets start to False, so Timer1 stops reading the output size.
-        start = Nothing
+        ' With start False, Timer1 stops reading the output size.
+        start = False
         MsgBox("Completed")
         Return 0
     End Function
