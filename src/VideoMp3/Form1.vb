@@ -46,15 +46,12 @@ Public Class Form1
         Dim fname_withOurExtension As String = LCase(IO.Path.GetFileName(Application.ExecutablePath))
         ' Creating the key first means the OpenSubKey below finds it.
         My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION").Close()
-        Dim rk2 As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION", True)
+        Dim rk As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION", True)
         ' An existing value for this executable is left as it is.
-        If rk2.GetValue(fname_withOurExtension) Is Nothing Then
-            Dim rk As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION", True)
-
+        If rk.GetValue(fname_withOurExtension) Is Nothing Then
             rk.SetValue(fname_withOurExtension, 11001, Microsoft.Win32.RegistryValueKind.DWord)
-            rk.Close()
         End If
-        rk2.Close()
+        rk.Close()
         ' Runs after the registry value is written.
         pencere()
     End Sub
