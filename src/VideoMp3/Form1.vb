@@ -136,8 +136,6 @@ Public Class Form1
             MsgBox("The output would overwrite the input file", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        If IO.File.Exists(TextBox2.Text) = True Then
-        End If
         ' RunWorkerAsync would throw while a conversion runs, so a click then starts nothing.
         If BackgroundWorker1.IsBusy Then Exit Sub
         BackgroundWorker1.RunWorkerAsync()

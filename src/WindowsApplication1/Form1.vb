@@ -102,10 +102,6 @@ Public Class Form1
         Do
 
 
-            If Me.BackgroundWorker1.CancellationPending = True Then
-
-            End If
-
             line = errorReader.ReadLine 'cikis bilgisinden okumayi baslat.
 
             If line.Contains("Duration") = True Then
@@ -144,8 +140,6 @@ Public Class Form1
         ElseIf LCase(Me.TextBox2.Text) = LCase(Me.TextBox1.Text) Then
             MsgBox("The output would overwrite the input file", MsgBoxStyle.Critical)
         Else
-            If (System.IO.File.Exists(TextBox2.Text)) = True Then
-            End If
             ' RunWorkerAsync would throw while a conversion runs, so a click then starts nothing.
             If Not Me.BackgroundWorker1.IsBusy Then Me.BackgroundWorker1.RunWorkerAsync()
 
