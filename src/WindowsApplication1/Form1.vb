@@ -15,7 +15,7 @@ Public Class Form1
         ' Any failing line is skipped. If the dialog is cancelled, FileName is empty and the
         ' FileInfo call fails, so TextBox2 keeps its old value.
         On Error Resume Next
-        ofd.Filter = ("Medya Dosyaları (Müzik ve Video)|*.mp3;*.wma;*.m3u;*.avi;*.mp4;*.mpg;*.3gp;*.flv;*.asf;*.wmv;*.asx;*.wav;*.swf;*.mkv|Tümü (*.*)|*.*")
+        ofd.Filter = "Medya Dosyaları (Müzik ve Video)|*.mp3;*.wma;*.m3u;*.avi;*.mp4;*.mpg;*.3gp;*.flv;*.asf;*.wmv;*.asx;*.wav;*.swf;*.mkv|Tümü (*.*)|*.*"
 
         ofd.ShowDialog()
 
@@ -25,7 +25,7 @@ Public Class Form1
         dosyaAdi = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
         ' The output goes beside the input, e.g. D:\v\clip.avi gives D:\v\clip.mp3. An .mp3 input
         ' gives its own path, which Convert refuses.
-        Me.TextBox2.Text = (dosyaBilgi.Directory.FullName + "\" & dosyaAdi & ".mp3")
+        Me.TextBox2.Text = dosyaBilgi.Directory.FullName & "\" & dosyaAdi & ".mp3"
 
 
     End Sub
